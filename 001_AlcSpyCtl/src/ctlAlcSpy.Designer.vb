@@ -1,0 +1,32 @@
+Partial Class ctlAlcSpy
+    Inherits System.Windows.Forms.UserControl
+
+    'Control overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Control Designer
+    Private components As System.ComponentModel.IContainer
+
+    ' NOTE: The following procedure is required by the Component Designer
+    ' It can be modified using the Component Designer. 
+    ' Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'ctlAlcSpy
+        '
+        Me.BackColor = System.Drawing.Color.Transparent
+        Me.Name = "ctlAlcSpy"
+        Me.Size = New System.Drawing.Size(33, 24)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
