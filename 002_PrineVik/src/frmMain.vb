@@ -485,30 +485,30 @@ Public Class frmMain
             If Not Me.AlcSpy Is Nothing Then
                 If Not Me.AlcSpy.TelCom Is Nothing Then
                     Select Case Me.AlcSpy.TelCom.ls
-                        Case AlcSpyCtl.AlcCom.LogState.Connected
+                        Case AlcSpyCtl.AlcCom.LogState.Authenticated
                             sTemp = "Verbunden"
                         Case AlcSpyCtl.AlcCom.LogState.CommandLine
                             sTemp = "Command Line"
-                        Case AlcSpyCtl.AlcCom.LogState.Answer_about_date
+                        Case AlcSpyCtl.AlcCom.LogState.date_ans
                             sTemp = "Aswer about date"
-                        Case AlcSpyCtl.AlcCom.LogState.Ask_about_date
+                        Case AlcSpyCtl.AlcCom.LogState.date_ask
                             sTemp = "Ask about date"
-                        Case AlcSpyCtl.AlcCom.LogState.Idle
+                        Case AlcSpyCtl.AlcCom.LogState.Disconnected
                             sTemp = "Getrennt"
                             ' Image index 0 is NoConn, 1 is Conn and 2 is InProgress, as keyed in
                             ' ImageList1.
                             Me.StatusConnectionIcon.Image = Me.ImageList1.Images(0)
-                        Case AlcSpyCtl.AlcCom.LogState.LoggedIn
+                        Case AlcSpyCtl.AlcCom.LogState.Logged
                             sTemp = "Angemeldet"
-                        Case AlcSpyCtl.AlcCom.LogState.LogIn
+                        Case AlcSpyCtl.AlcCom.LogState.Login
                             sTemp = "Anmeldung"
-                        Case AlcSpyCtl.AlcCom.LogState.Passwd
+                        Case AlcSpyCtl.AlcCom.LogState.Password
                             sTemp = "Kennwort"
-                        Case AlcSpyCtl.AlcCom.LogState.Spy
+                        Case AlcSpyCtl.AlcCom.LogState.Spy_Started
                             sTemp = "Überwachung aktiv"
-                        Case AlcSpyCtl.AlcCom.LogState.Begin
+                        Case AlcSpyCtl.AlcCom.LogState.Spy_Starting
                             sTemp = "Überwachung wird gestartet"
-                        Case AlcSpyCtl.AlcCom.LogState.Start
+                        Case AlcSpyCtl.AlcCom.LogState.StartSession
                             sTemp = "Start Session"
                         Case Else
                             sTemp = "unbekannt"
@@ -575,11 +575,11 @@ Public Class frmMain
             If Me.AlcSpy.TelCom Is Nothing Then Return Nothing
 
             Select Case Me.AlcSpy.TelCom.ls
-                Case AlcSpyCtl.AlcCom.LogState.Connected
+                Case AlcSpyCtl.AlcCom.LogState.Authenticated
                 Case AlcSpyCtl.AlcCom.LogState.CommandLine
-                Case AlcSpyCtl.AlcCom.LogState.Answer_about_date
-                Case AlcSpyCtl.AlcCom.LogState.Ask_about_date
-                Case AlcSpyCtl.AlcCom.LogState.Idle
+                Case AlcSpyCtl.AlcCom.LogState.date_ans
+                Case AlcSpyCtl.AlcCom.LogState.date_ask
+                Case AlcSpyCtl.AlcCom.LogState.Disconnected
                     If gKey.Valid Then
                         Me.StatusConnectionIcon.Image = Me.ImageList1.Images(2)
 
@@ -612,12 +612,12 @@ Public Class frmMain
                         Me.StatusConnectionIcon.Image = Me.ImageList1.Images(1)
                         Return True
                     End If
-                Case AlcSpyCtl.AlcCom.LogState.LoggedIn
-                Case AlcSpyCtl.AlcCom.LogState.LogIn
-                Case AlcSpyCtl.AlcCom.LogState.Passwd
-                Case AlcSpyCtl.AlcCom.LogState.Spy
-                Case AlcSpyCtl.AlcCom.LogState.Begin
-                Case AlcSpyCtl.AlcCom.LogState.Start
+                Case AlcSpyCtl.AlcCom.LogState.Logged
+                Case AlcSpyCtl.AlcCom.LogState.Login
+                Case AlcSpyCtl.AlcCom.LogState.Password
+                Case AlcSpyCtl.AlcCom.LogState.Spy_Started
+                Case AlcSpyCtl.AlcCom.LogState.Spy_Starting
+                Case AlcSpyCtl.AlcCom.LogState.StartSession
                     If gKey.Valid Then
                         Me.StatusConnectionIcon.Image = Me.ImageList1.Images(2)
 
@@ -666,20 +666,20 @@ Public Class frmMain
             If Me.AlcSpy Is Nothing Then Return
             If Me.AlcSpy.TelCom Is Nothing Then Return
             Select Case Me.AlcSpy.TelCom.ls
-                Case AlcSpyCtl.AlcCom.LogState.Connected
+                Case AlcSpyCtl.AlcCom.LogState.Authenticated
                 Case AlcSpyCtl.AlcCom.LogState.CommandLine
-                Case AlcSpyCtl.AlcCom.LogState.Answer_about_date
-                Case AlcSpyCtl.AlcCom.LogState.Ask_about_date
-                Case AlcSpyCtl.AlcCom.LogState.Idle
-                Case AlcSpyCtl.AlcCom.LogState.LoggedIn
-                Case AlcSpyCtl.AlcCom.LogState.LogIn
-                Case AlcSpyCtl.AlcCom.LogState.Passwd
-                Case AlcSpyCtl.AlcCom.LogState.Spy
+                Case AlcSpyCtl.AlcCom.LogState.date_ans
+                Case AlcSpyCtl.AlcCom.LogState.date_ask
+                Case AlcSpyCtl.AlcCom.LogState.Disconnected
+                Case AlcSpyCtl.AlcCom.LogState.Logged
+                Case AlcSpyCtl.AlcCom.LogState.Login
+                Case AlcSpyCtl.AlcCom.LogState.Password
+                Case AlcSpyCtl.AlcCom.LogState.Spy_Started
                     Me.AlcSpy.Disconnect()
                     Me.CloseRefDb()
                     Me.StatusConnectionIcon.Image = Me.ImageList1.Images(0)
-                Case AlcSpyCtl.AlcCom.LogState.Begin
-                Case AlcSpyCtl.AlcCom.LogState.Start
+                Case AlcSpyCtl.AlcCom.LogState.Spy_Starting
+                Case AlcSpyCtl.AlcCom.LogState.StartSession
                 Case Else
             End Select
         Catch ex As Exception
@@ -939,6 +939,12 @@ Public Class frmMain
     ''' </summary>
     Public Sub ShowDialogWithContact()
         Try
+            ' NewCall arrives on the telnet or replay thread; the window and timHide belong to the
+            ' UI thread.
+            If Me.InvokeRequired Then
+                Me.Invoke(ShowDialogWithContactDg)
+                Return
+            End If
             If Not Me.Visible Then
                 If Me.WindowState = FormWindowState.Minimized Then
                     Me.WindowState = FormWindowState.Normal
@@ -970,10 +976,10 @@ Public Class frmMain
         Dim refc As RefContact
         Try
             sCall = " **** "
-            If t3c.CallT = AlcSpyCtl.t3Event_Segment.CallType.Outgoing Then '<-- Outgoing
+            If t3c.CallT = AlcSpyCtl.t3Event_Segment.CallType.ctOutgoing Then '<-- Outgoing
                 sCall = " -->> "
             End If
-            If t3c.CallT = AlcSpyCtl.t3Event_Segment.CallType.Incoming Then '<-- Incoming
+            If t3c.CallT = AlcSpyCtl.t3Event_Segment.CallType.ctIncomming Then '<-- Incoming
                 sCall = " <<-- "
             End If
             SetText(sCall & t3c.ToString & vbNewLine)
@@ -1259,4 +1265,75 @@ Public Class frmMain
 
     Private Sub AlcSpy_Log2DB(ByVal t3c As AlcSpyCtl.t3Call, ByVal d As Date) Handles AlcSpy.Log2DB
     End Sub
+
+#Region "Call log"
+    ''' <summary>
+    ''' Writes one call into the Robot table of the SQL Server database set in gCfg. An empty
+    ''' Email is left out, and id is the table's own.
+    ''' </summary>
+    Private Sub Log2DB(ByVal sCalledId As String, ByVal sCallingId As String, ByVal sCpl As String, ByVal sCryst As String, ByVal sDatum As String, ByVal sStatus As String, ByVal sEmail As String)
+        Dim db As New clsSQLDatabase
+        Dim oFields As New Collection
+        db.mServer = gCfg.sSpyServer
+        db.mDatabase = gCfg.sSpyDatabase
+        db.mUser = gCfg.sSpyUser
+        db.mPassword = gCfg.sSpyPassword
+        db.m_WriteToLog = AddressOf ErrLog.ErrorAction
+
+        AddSqlField(oFields, "Calledid", sCalledId)
+        AddSqlField(oFields, "Callingid", sCallingId)
+        AddSqlField(oFields, "cpl", sCpl)
+        AddSqlField(oFields, "cryst", sCryst)
+        AddSqlField(oFields, "Status", sStatus)
+        Dim fv As New clsSQLDatabase.rFieldValue
+        fv.sFieldName = "Datum"
+        fv.eFieldType = clsSQLDatabase.eFieldDataType.TYPE_DATETIME
+        fv.dtValue = CDate(sDatum)
+        oFields.Add(fv)
+        If Trim(sEmail) <> "" Then
+            fv.sFieldName = "Email"
+            fv.eFieldType = clsSQLDatabase.eFieldDataType.TYPE_INTEGER
+            fv.iValue = CInt(sEmail)
+            oFields.Add(fv)
+        End If
+
+        db.InsertRecord("Robot", oFields)
+    End Sub
+    Private Sub AddSqlField(ByVal oFields As Collection, ByVal sName As String, ByVal sValue As String)
+        Dim fv As New clsSQLDatabase.rFieldValue
+        fv.sFieldName = sName
+        fv.eFieldType = clsSQLDatabase.eFieldDataType.TYPE_STRING
+        fv.sValue = sValue
+        oFields.Add(fv)
+    End Sub
+
+    ''' <summary>
+    ''' Writes one call into the TeliMan protocol database, TriusPath\TMServer\Protocol.mdb.
+    ''' Without TriusPath nothing is written.
+    ''' </summary>
+    Private Sub Log2Protocol(ByVal sCalledId As String, ByVal sCallingId As String, ByVal dDatum As Date)
+        Dim sTriusPath As String = Reg.GetKeyStringHKLM(Reg.RegPathDefault, "TriusPath", "")
+        If Len(sTriusPath) = 0 Then Return
+
+        Dim db As New clsMdbDatabase
+        Dim oFields As New Collection
+        db.mFile = sTriusPath & "\TMServer\Protocol.mdb"
+        db.m_WriteToLog = AddressOf ErrLog.ErrorAction
+
+        Dim fv As New clsMdbDatabase.rFieldValue
+        fv.eFieldType = clsMdbDatabase.eFieldDataType.TYPE_STRING
+        fv.sFieldName = "Calledid"
+        fv.sValue = sCalledId
+        oFields.Add(fv)
+        fv.sFieldName = "Callingid"
+        fv.sValue = sCallingId
+        oFields.Add(fv)
+        fv.sFieldName = "Datum"
+        fv.eFieldType = clsMdbDatabase.eFieldDataType.TYPE_DATETIME
+        fv.dtValue = dDatum
+        oFields.Add(fv)
+
+        db.InsertRecord("Protocol", oFields)
+    End Sub
+#End Region
 End Class

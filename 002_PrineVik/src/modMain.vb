@@ -15,6 +15,37 @@ Module modMain
 
     Public gKey As LicenseKey
 
+    ''' <summary>
+    ''' Sets up the error log, registry access, licence key and settings, in this order, so that
+    ''' the first-run configuration dialog opened by gCfg.Initialize can set gKey.Key and read Reg.
+    ''' </summary>
+    Public Function MainStart() As Boolean
+        Try
+            cl = Command()
+            gDebug = InStr(1, cl, "debug", CompareMethod.Text) > 0
+
+            ErrLog = New LogModule
+            ErrLog.ActiveErrorLevel = LogModule.erClass.erAll
+            ErrLog.LogOutputDevice = LogModule.ldLogOutputDevice.ldFile
+            ErrLog.DebugLog("SELRODEX Start", LogModule.ldLogOutputDevice.ldFile)
+
+            Reg = New RegClass
+
+            gKey = New LicenseKey
+            gKey.m_WriteToLog = AddressOf ErrLog.ErrorAction
+
+            gCfg = New GlobalConfig
+            gCfg.Initialize()
+            gCfg.CheckPbiSrvPath()
+
+            gKey.Key = gCfg.sLicenceKey
+            Return True
+        Catch ex As Exception
+            MsgBox("modMain.MainStart " & ex.ToString, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
     Public Sub MainStop()
         Try
             ErrLog.DebugLog("SELRODEX End", LogModule.ldLogOutputDevice.ldFile)
