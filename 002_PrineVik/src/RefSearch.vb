@@ -65,13 +65,17 @@ Public Class RefSearch
                 Next
                 Dim res As Collection = db.GetRecord(r.RefTable, sColumn, refc.NumToFind, fields)
                 If res IsNot Nothing Then
+                    Dim v As New List(Of String)
+                    For Each fv As clsMdbDatabase.rFieldValue In res
+                        v.Add(fv.sValue)
+                    Next
                     Dim c As New RefContact
                     c.NumToFind = refc.NumToFind
-                    c.PhoneNumber = res(1).sValue
-                    c.CompletePhoneNumber = res(2).sValue
-                    c.FirstName = res(3).sValue
-                    c.LastName = res(4).sValue
-                    c.Company = res(5).sValue
+                    c.PhoneNumber = v(0)
+                    c.CompletePhoneNumber = v(1)
+                    c.FirstName = v(2)
+                    c.LastName = v(3)
+                    c.Company = v(4)
                     c.Database = r.Name
                     suItems.Add(c)
                     bFound = True
