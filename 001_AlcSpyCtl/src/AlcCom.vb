@@ -722,6 +722,7 @@ Public Class AlcCom
                     Event_Num += 1
 
                     seg.Printed = True
+                    PrintInfo(txtPrint & vbCrLf)
 
                 End If
 

@@ -202,7 +202,7 @@ Public Class t3Event_Segment
                 If s.IndexOf("BUSY") >= 0 Then
                     Cause = EventCause.ecBusy
                     Add_Seg_txt("CAUSE " & Cause.ToString)
-                ElseIf s.IndexOf("BUSY") >= 0 Then
+                ElseIf s.IndexOf("MESSAGE NOT COMPATIBLE WITH CALL STATE") >= 0 Then
                     Cause = EventCause.ecMessageNotCompatibleWithCallState
                     Add_Seg_txt("CAUSE " & Cause.ToString)
                 ElseIf s.IndexOf("UNSPECIFIED") >= 0 Then

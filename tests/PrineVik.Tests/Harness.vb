@@ -119,6 +119,31 @@ Module Harness
         Return handled
     End Function
 
+    ''' <summary>
+    ''' Runs each act in turn on the next modal window (frmConfiguration or a message box) from a
+    ''' timer tick, as a user answering it would.
+    ''' </summary>
+    Public Sub WhenModal(ByVal ParamArray acts As Action(Of Form)())
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        Dim seen As New HashSet(Of Form)
+        Dim n As Integer = 0
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms
+                                   If fm.Modal AndAlso seen.Add(fm) Then
+                                       n += 1
+                                       If n = acts.Length Then t.Stop()
+                                       acts(n - 1)(fm)
+                                       Return
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Public Function Answer(ByVal r As DialogResult) As Action(Of Form)
+        Return Sub(fm) fm.DialogResult = r
+    End Function
+
     Public Function FreePort() As Integer
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
