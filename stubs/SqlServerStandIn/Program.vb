@@ -1,6 +1,7 @@
 ' Stand-in for SQL Server: a console TDS 7.4 listener on a loopback port. It takes SqlClient's
 ' login (SQL Server authentication, checked against the user and password it was started with)
-' and runs the plain batches and sp_executesql calls it is sent against a SQLite file.
+' and runs the plain batches and sp_executesql calls it is sent against a SQLite file, answering
+' with the row count (no result sets).
 '
 '   mono SqlServerStandIn.exe <port> <user> <password> <sqlite-file> [<sql-file>]
 '

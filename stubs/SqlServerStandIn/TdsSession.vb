@@ -1,6 +1,7 @@
 ' Part of the stand-in for SQL Server (see Program.vb): one client connection. It reads TDS
 ' messages (a message may span several packets; the last one has status EOM) and answers them:
-' PRELOGIN (no encryption), LOGIN7, SQL batch, RPC to sp_executesql, attention.
+' PRELOGIN (no encryption), LOGIN7, SQL batch, RPC to sp_executesql, attention. Statements run
+' without result sets: the answer is the row count, as clsSQLDatabase.InsertRecord reads it.
 Class TdsSession
 
     ' Packet types (client to server, and the one reply type).
@@ -17,10 +18,8 @@ Class TdsSession
 
     ' Reply tokens.
     Private Const TOK_RETURNSTATUS As Byte = &H79
-    Private Const TOK_COLMETADATA As Byte = &H81
     Private Const TOK_ERROR As Byte = &HAA
     Private Const TOK_LOGINACK As Byte = &HAD
-    Private Const TOK_ROW As Byte = &HD1
     Private Const TOK_ENVCHANGE As Byte = &HE3
     Private Const TOK_DONE As Byte = &HFD
     Private Const TOK_DONEPROC As Byte = &HFE
@@ -33,22 +32,9 @@ Class TdsSession
     Private Const DONE_COUNT As UShort = &H10
     Private Const DONE_ATTN As UShort = &H20
 
-    Private Const CURCMD_SELECT As UShort = &HC1
-
     ' Latin1_General, case-insensitive, accent-sensitive (LCID 0x0409, sort id 0x34).
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
     Private Const ServerName As String = "SqlServerStandIn"
-
-    ''' <summary>The TDS types a result column is sent as.</summary>
-    Private Enum ColKind
-        None = -1
-        Int4
-        Int8
-        Float
-        Bit
-        DateTime
-        Text
-    End Enum
 
     Private ReadOnly mClient As TcpClient
     Private ReadOnly mStream As NetworkStream
@@ -247,34 +233,19 @@ Class TdsSession
     End Sub
 
     ''' <summary>
-    ''' Runs sql against SQLite with the named parameters and writes the result sets, the row
-    ''' count and the closing DONE (DONE for a batch; DONEINPROC, RETURNSTATUS, DONEPROC for
-    ''' sp_executesql). On failure only an ERROR with SQLite's message and a DONE with the error
-    ''' flag are written.
+    ''' Runs sql against SQLite with the named parameters and writes the row count and the closing
+    ''' DONE (DONE for a batch; DONEINPROC, RETURNSTATUS, DONEPROC for sp_executesql). On failure
+    ''' only an ERROR with SQLite's message and a DONE with the error flag are written.
     ''' </summary>
     Private Sub Execute(ByVal w As BinaryWriter, ByVal sql As String, ByVal names As List(Of String), ByVal values As List(Of Object), ByVal inProc As Boolean)
-        Dim body As New MemoryStream
-        Dim bw As New BinaryWriter(body)
-        Dim doneToken As Byte = If(inProc, TOK_DONEINPROC, TOK_DONE)
-        Dim resultSets As Integer = 0
-        Dim affected As Integer = -1
+        Dim affected As Integer
         Try
             SyncLock Program.DbLock
                 Using cmd As New SqliteCommand(sql, Program.Db)
                     For i As Integer = 0 To names.Count - 1
                         cmd.Parameters.Add(New SqliteParameter(names(i), ToSqlite(values(i))))
                     Next
-                    Using rdr As SqliteDataReader = cmd.ExecuteReader()
-                        Do
-                            If rdr.FieldCount > 0 Then
-                                Dim rows As Integer = WriteResultSet(bw, rdr)
-                                WriteDone(bw, doneToken, DONE_MORE Or DONE_COUNT, CURCMD_SELECT, rows)
-                                resultSets += 1
-                            End If
-                        Loop While rdr.NextResult()
-                        rdr.Close()
-                        affected = rdr.RecordsAffected
-                    End Using
+                    affected = cmd.ExecuteNonQuery()
                 End Using
             End SyncLock
         Catch ex As Exception
@@ -284,15 +255,10 @@ Class TdsSession
             WriteDone(w, If(inProc, TOK_DONEPROC, TOK_DONE), DONE_ERROR, 0, 0)
             Return
         End Try
-        bw.Flush()
-        w.Write(body.ToArray())
-        Log(If(inProc, "sp_executesql", "batch") & ": " & sql & " -> " &
-            If(resultSets > 0, resultSets & " result set(s)", affected & " row(s)"))
-        If resultSets = 0 AndAlso affected >= 0 Then
-            WriteDone(w, doneToken, If(inProc, DONE_MORE, DONE_FINAL) Or DONE_COUNT, 0, affected)
-        ElseIf Not inProc Then
-            WriteDone(w, TOK_DONE, DONE_FINAL, 0, 0)
-        End If
+        Log(If(inProc, "sp_executesql", "batch") & ": " & sql & " -> " & affected & " row(s)")
+        Dim status As UShort = If(inProc, DONE_MORE, DONE_FINAL)
+        If affected >= 0 Then status = status Or DONE_COUNT
+        WriteDone(w, If(inProc, TOK_DONEINPROC, TOK_DONE), status, 0, Math.Max(affected, 0))
         If inProc Then
             w.Write(TOK_RETURNSTATUS)
             w.Write(0)
@@ -306,144 +272,6 @@ Class TdsSession
         If TypeOf value Is Boolean Then Return If(CBool(value), 1, 0)
         Return value
     End Function
-
-    ' ---- Result sets -------------------------------------------------------------------------
-
-    ''' <summary>
-    ''' COLMETADATA and ROW tokens for the reader's current result set; returns the row count.
-    ''' Each column's type is taken from its values: whole numbers as INT (BIGINT when one does
-    ''' not fit), reals as FLOAT, booleans as BIT, dates as DATETIME, anything else as NVARCHAR(MAX).
-    ''' </summary>
-    Private Shared Function WriteResultSet(ByVal w As BinaryWriter, ByVal rdr As SqliteDataReader) As Integer
-        Dim n As Integer = rdr.FieldCount
-        Dim rows As New List(Of Object())
-        Do While rdr.Read()
-            Dim row(n - 1) As Object
-            For i As Integer = 0 To n - 1
-                row(i) = CellValue(rdr, i)
-            Next
-            rows.Add(row)
-        Loop
-        Dim kinds(n - 1) As ColKind
-        For i As Integer = 0 To n - 1
-            kinds(i) = ColumnKind(rdr, rows, i)
-        Next
-
-        w.Write(TOK_COLMETADATA)
-        w.Write(CUShort(n))
-        For i As Integer = 0 To n - 1
-            w.Write(0UI)            ' user type
-            w.Write(CUShort(1))     ' flags: nullable
-            Select Case kinds(i)
-                Case ColKind.Int4 : w.Write(New Byte() {&H26, 4})
-                Case ColKind.Int8 : w.Write(New Byte() {&H26, 8})
-                Case ColKind.Float : w.Write(New Byte() {&H6D, 8})
-                Case ColKind.Bit : w.Write(New Byte() {&H68, 1})
-                Case ColKind.DateTime : w.Write(New Byte() {&H6F, 8})
-                Case Else
-                    w.Write(CByte(&HE7))
-                    w.Write(UShort.MaxValue)  ' NVARCHAR(MAX): values go as PLP
-                    w.Write(Collation)
-            End Select
-            w.Write(UnicodeBVarchar(rdr.GetName(i)))
-        Next
-        For Each row As Object() In rows
-            w.Write(TOK_ROW)
-            For i As Integer = 0 To n - 1
-                WriteCell(w, kinds(i), row(i))
-            Next
-        Next
-        Return rows.Count
-    End Function
-
-    Private Shared Function CellValue(ByVal rdr As SqliteDataReader, ByVal i As Integer) As Object
-        Try
-            Return rdr.GetValue(i)
-        Catch ex As Exception
-            ' Mono.Data.Sqlite converts by the declared column type and may fail on odd text.
-            Try
-                Return rdr.GetString(i)
-            Catch ex2 As Exception
-                Return DBNull.Value
-            End Try
-        End Try
-    End Function
-
-    Private Shared Function ColumnKind(ByVal rdr As SqliteDataReader, ByVal rows As List(Of Object()), ByVal i As Integer) As ColKind
-        Dim kind As ColKind = ColKind.None
-        For Each row As Object() In rows
-            If TypeOf row(i) Is DBNull Then Continue For
-            Dim k As ColKind = KindOf(row(i).GetType(), row(i))
-            If kind = ColKind.None OrElse kind = k Then
-                kind = k
-            ElseIf IsNumber(kind) AndAlso IsNumber(k) Then
-                kind = CType(Math.Max(CInt(kind), CInt(k)), ColKind)  ' Int4 < Int8 < Float
-            Else
-                kind = ColKind.Text
-            End If
-        Next
-        If kind = ColKind.None Then
-            Try
-                kind = KindOf(rdr.GetFieldType(i), Nothing)
-            Catch ex As Exception
-                kind = ColKind.Text
-            End Try
-        End If
-        Return kind
-    End Function
-
-    Private Shared Function IsNumber(ByVal kind As ColKind) As Boolean
-        Return kind = ColKind.Int4 OrElse kind = ColKind.Int8 OrElse kind = ColKind.Float
-    End Function
-
-    Private Shared Function KindOf(ByVal t As Type, ByVal value As Object) As ColKind
-        Select Case Type.GetTypeCode(t)
-            Case TypeCode.Boolean : Return ColKind.Bit
-            Case TypeCode.Byte, TypeCode.SByte, TypeCode.Int16, TypeCode.UInt16, TypeCode.Int32
-                Return ColKind.Int4
-            Case TypeCode.Int64, TypeCode.UInt32, TypeCode.UInt64
-                If value IsNot Nothing AndAlso CDec(value) >= Integer.MinValue AndAlso CDec(value) <= Integer.MaxValue Then Return ColKind.Int4
-                Return ColKind.Int8
-            Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal : Return ColKind.Float
-            Case TypeCode.DateTime : Return ColKind.DateTime
-            Case Else : Return ColKind.Text
-        End Select
-    End Function
-
-    Private Shared Sub WriteCell(ByVal w As BinaryWriter, ByVal kind As ColKind, ByVal value As Object)
-        Dim isNull As Boolean = TypeOf value Is DBNull
-        Select Case kind
-            Case ColKind.Text
-                If isNull Then
-                    w.Write(ULong.MaxValue)
-                Else
-                    Dim bytes As Byte() = Encoding.Unicode.GetBytes(Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
-                    w.Write(CULng(bytes.Length))
-                    If bytes.Length > 0 Then
-                        w.Write(CUInt(bytes.Length))
-                        w.Write(bytes)
-                    End If
-                    w.Write(0UI)
-                End If
-            Case Else
-                If isNull Then
-                    w.Write(CByte(0))
-                    Return
-                End If
-                Select Case kind
-                    Case ColKind.Int4 : w.Write(CByte(4)) : w.Write(CInt(value))
-                    Case ColKind.Int8 : w.Write(CByte(8)) : w.Write(CLng(value))
-                    Case ColKind.Float : w.Write(CByte(8)) : w.Write(CDbl(value))
-                    Case ColKind.Bit : w.Write(CByte(1)) : w.Write(CByte(If(CBool(value), 1, 0)))
-                    Case ColKind.DateTime
-                        ' Days since 1900-01-01 and 1/300 seconds since midnight.
-                        Dim d As DateTime = CDate(value)
-                        w.Write(CByte(8))
-                        w.Write(CInt((d.Date - PayloadReader.Epoch).TotalDays))
-                        w.Write(CUInt(Math.Min(25919999, Math.Round(d.TimeOfDay.TotalMilliseconds * 0.3))))
-                End Select
-        End Select
-    End Sub
 
     ' ---- Tokens ------------------------------------------------------------------------------
 
