@@ -51,18 +51,18 @@ Public Class RefSearch
     ''' </summary>
     Private Function Search(ByVal refc As RefContact, ByVal suItems As Collection, ByVal sColumn As String) As Boolean
         Dim bFound As Boolean = False
+        Dim fields As New Collection
+        For Each sName As String In {"PhoneNumber", "CompletePhoneNumber", "FirstName", "LastName", "Company"}
+            Dim fv As New clsMdbDatabase.rFieldValue
+            fv.sFieldName = sName
+            fv.eFieldType = clsMdbDatabase.eFieldDataType.TYPE_STRING
+            fields.Add(fv)
+        Next
         For Each r As PbIniSrvDataSet.DataBasesRow In Books()
             Try
                 Dim db As New clsMdbDatabase
                 db.m_WriteToLog = AddressOf ErrLog.ErrorAction
                 db.mFile = New OleDb.OleDbConnectionStringBuilder(r.RefConnStr).DataSource
-                Dim fields As New Collection
-                For Each sName As String In {"PhoneNumber", "CompletePhoneNumber", "FirstName", "LastName", "Company"}
-                    Dim fv As New clsMdbDatabase.rFieldValue
-                    fv.sFieldName = sName
-                    fv.eFieldType = clsMdbDatabase.eFieldDataType.TYPE_STRING
-                    fields.Add(fv)
-                Next
                 Dim res As Collection = db.GetRecord(r.RefTable, sColumn, refc.NumToFind, fields)
                 If res IsNot Nothing Then
                     Dim v As New List(Of String)
