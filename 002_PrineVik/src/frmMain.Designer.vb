@@ -326,7 +326,6 @@ Partial Class frmMain
         '
         'HiddenMenuStrip
         '
-        Me.HiddenMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DebugOnToolStripMenuItem, Me.DebugOffToolStripMenuItem})
         Me.HiddenMenuStrip.Location = New System.Drawing.Point(0, 0)
         Me.HiddenMenuStrip.Name = "HiddenMenuStrip"
         Me.HiddenMenuStrip.Size = New System.Drawing.Size(306, 24)
@@ -351,6 +350,7 @@ Partial Class frmMain
                     Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
         Me.DebugOffToolStripMenuItem.Size = New System.Drawing.Size(69, 20)
         Me.DebugOffToolStripMenuItem.Text = "Debug Off"
+        Me.HiddenMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DebugOnToolStripMenuItem, Me.DebugOffToolStripMenuItem})
         '
         'frmMain
         '
@@ -365,7 +365,7 @@ Partial Class frmMain
         Me.MinimizeBox = False
         Me.Name = "frmMain"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "SELRODEX"
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()

@@ -147,15 +147,22 @@ Public Class ProgramTests
         c.LogToScr = True
         f = OpenMain(c)
         Assert.True(f.SplitContainer1.Panel2Collapsed)
-        f.DebugOnToolStripMenuItem.PerformClick()
+        PressKeys(f, Keys.D)
         Assert.False(f.SplitContainer1.Panel2Collapsed)
         Assert.True(f.ConnectToolStripMenuItem.Available And f.DisconnectToolStripMenuItem.Available)
         Replay(f, 1, IncomingBusy("301234567", "45"))
         Assert.Contains("Event Num: 0", f.DebugTextBox.Text)
         Assert.Contains(" <<-- Call Channel:", f.DebugTextBox.Text)
-        f.DebugOffToolStripMenuItem.PerformClick()
+        PressKeys(f, Keys.N)
         Assert.True(f.SplitContainer1.Panel2Collapsed)
         Assert.False(f.ConnectToolStripMenuItem.Available Or f.DisconnectToolStripMenuItem.Available)
+    End Sub
+
+    ''' <summary>Ctrl+Shift+Alt and the key, as the focused window receives them.</summary>
+    Private Sub PressKeys(ByVal form As Form, ByVal key As Keys)
+        Dim process = GetType(Form).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim keyDown As Message = Message.Create(form.Handle, &H100, New IntPtr(key), IntPtr.Zero)
+        Assert.True(CBool(process.Invoke(form, New Object() {keyDown, key Or Keys.Control Or Keys.Shift Or Keys.Alt})))
     End Sub
 
     <Fact>
@@ -181,6 +188,7 @@ Public Class ProgramTests
         f = New PrineVik.frmMain
         f.Show()
         Pump(100)
+        Assert.Equal(New Drawing.Point(40, 50), f.Location)
         Assert.Equal(New Drawing.Size(420, 310), f.Size)
         Assert.Equal(123, f.FindListView.Columns(2).Width)
         Assert.Equal(4, f.FindListView.Columns(0).DisplayIndex)
