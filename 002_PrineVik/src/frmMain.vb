@@ -247,6 +247,7 @@ Public Class frmMain
             gCfg.Column4_Index = Me.FindListView.Columns(4).DisplayIndex
 
             gCfg.AllwaysOnTop = Me.AllwaysOnTopToolStripMenuItem.Checked
+            Me.NotifyIcon1.Visible = False
 
             MainStop()
         Catch ex As Exception

@@ -184,6 +184,7 @@ Public Class ProgramTests
         f.ExitToolStripMenuItem1.PerformClick()
         Pump(100)
         Assert.True(f.IsDisposed)
+        Assert.False(f.NotifyIcon1.Visible, "the tray icon goes while Windows Forms still runs, not in a finalizer")
 
         f = New PrineVik.frmMain
         f.Show()
