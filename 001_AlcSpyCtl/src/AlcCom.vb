@@ -464,10 +464,15 @@ Public Class AlcCom
     '******************************************************************
     Private Sub ConnectProcedure(ByVal Params As Object)
         ' Params is required by WaitCallback and not used.
-        tel.Connect()
-        PrintInfo("Connected" & vbCrLf)
-        ls = LogState.StartSession
-        InteractiveSession()
+        Try
+            tel.Connect()
+            PrintInfo("Connected" & vbCrLf)
+            ls = LogState.StartSession
+            InteractiveSession()
+        Catch ex As Exception
+            ' Nothing above this pool thread would catch it, so it is reported here.
+            TelComError("ConnectProcedure Error " & ex.ToString)
+        End Try
     End Sub
 
 
@@ -534,32 +539,33 @@ Public Class AlcCom
             tel.Receive()
 
             ' Each step sends one command and moves to a state that waits for the reply, so every
-            ' command goes out once. DataAvailable sets the states checked here from received
-            ' text. The loop ends when the trace has started or when Disconnect or a dropped
-            ' connection clears DoLogin.
+            ' command goes out once. The waiting state is set before the command is sent, so a
+            ' quick reply is not checked against the old state. DataAvailable sets the states
+            ' checked here from received text. The loop ends when the trace has started or when
+            ' Disconnect or a dropped connection clears DoLogin.
             Do While (DoLogin)
                 System.Windows.Forms.Application.DoEvents()
                 If (ls = LogState.Login) Then
-                    tel.Send(User & tel.CRLF)
                     ls = LogState.Logged
+                    tel.Send(User & tel.CRLF)
                     PrintInfo(ls.ToString & vbCrLf)
                 End If
 
                 If (ls = LogState.Password) Then
-                    tel.Send(Passwd & tel.CRLF)
                     ls = LogState.Authenticated
+                    tel.Send(Passwd & tel.CRLF)
                     PrintInfo(ls.ToString & vbCrLf)
                 End If
 
                 If (ls = LogState.CommandLine) Then
-                    tel.Send("date -I" & tel.CRLF)
                     ls = LogState.date_ask
+                    tel.Send("date -I" & tel.CRLF)
                     PrintInfo(ls.ToString & vbCrLf)
                 End If
 
                 If (ls = LogState.date_ans) Then
-                    tel.Send("t3" & tel.CRLF)
                     ls = LogState.Spy_Starting
+                    tel.Send("t3" & tel.CRLF)
                     PrintInfo(ls.ToString & vbCrLf)
                 End If
 

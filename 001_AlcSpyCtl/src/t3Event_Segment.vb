@@ -124,7 +124,7 @@ Public Class t3Event_Segment
                 If s.IndexOf("CONNECTED_NUMBER") >= 0 Then
                     gr = Rgx0.Match(s).Groups(1)
                     ConnectedID = Trim(gr.Value)
-                    Add_Seg_txt("CALLED_NUMBER " & CalledID)
+                    Add_Seg_txt("CONNECTED_NUMBER " & ConnectedID)
                 End If
             End If
 

@@ -39,8 +39,7 @@ Public Class TelnetWrapper
     End Property
 
     ''' <summary>
-    ''' A link that can't be made raises Disconnected instead of throwing, since AlcCom calls this
-    ''' from a pool thread.
+    ''' A link that can't be made raises Disconnected, then the error is passed on.
     ''' </summary>
     Public Sub Connect()
         Try
@@ -49,6 +48,7 @@ Public Class TelnetWrapper
             stream = client.GetStream()
         Catch ex As Exception
             EndLink()
+            Throw
         End Try
     End Sub
 

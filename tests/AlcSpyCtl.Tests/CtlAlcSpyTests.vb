@@ -90,8 +90,10 @@ Public Class CtlAlcSpyTests
     End Sub
 
     <Fact>
-    Public Sub Connect_WrongPassword_StopsShortOfReady()
+    Public Sub Connect_WrongPasswordOrNoPbx_StopsShortOfReady()
+        Dim port As String
         Using srv As PbxServer = StartPbx()
+            port = srv.Port.ToString()
             Dim h As New Host(AllOn)
             h.WaitFor = "Login incorrect"
             h.Connect(srv, "wrong")
@@ -100,6 +102,14 @@ Public Class CtlAlcSpyTests
             Assert.Equal(AlcCom.LogState.Authenticated, h.Spy.TelCom.ls)
             h.Spy.Disconnect()
         End Using
+
+        ' With nothing listening, the failed connect is reported, not left to end the process.
+        Dim failed As New ManualResetEvent(False)
+        Dim h2 As New Host(AllOn)
+        AddHandler h2.Spy.TelComErr, Sub(t) If t.StartsWith("ConnectProcedure Error") Then failed.Set()
+        h2.Spy.Connect("127.0.0.1", port, "login", "Password", "Romprise", "user", "secret")
+        Assert.True(failed.WaitOne(Wait))
+        Assert.Equal(AlcCom.LogState.Disconnected, h2.Spy.TelCom.ls)
     End Sub
 
     <Fact>
