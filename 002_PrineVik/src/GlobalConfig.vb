@@ -135,7 +135,8 @@ Public Class GlobalConfig
             fs.Close()
             s = Nothing
             Return True
-        Catch
+        Catch ex As Exception
+            ErrLog.ErrorAction("GlobalConfig.Save " & ex.ToString)
             Return False
         End Try
     End Function
@@ -151,6 +152,7 @@ Public Class GlobalConfig
             fs.Close()
             Return True
         Catch
+            If Not fs Is Nothing Then fs.Close()
             Return False
         End Try
 

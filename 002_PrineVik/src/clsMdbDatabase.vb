@@ -143,6 +143,8 @@ Public Class clsMdbDatabase
         Catch ex As Exception
             WriteErrLog("GetRecord: " & Err.Description, bShowErrMsg)
             oResult = Nothing
+            If Not oReader Is Nothing Then oReader.Close()
+            If Not oConnection Is Nothing Then oConnection.Close()
         End Try
 
         oReader = Nothing
@@ -286,6 +288,7 @@ Public Class clsMdbDatabase
         Catch ex As Exception
             WriteErrLog("DoSQLCommandNoQuery: " & Err.Description, bShowErrMsg)
             DoSQLCommandNoQuery = False
+            If Not conn Is Nothing Then conn.Close()
         End Try
 
         CommandToExecute = Nothing

@@ -111,6 +111,7 @@ Class clsSQLDatabase
         Catch ex As Exception
             WriteErrLog("GetRecord: " & Err.Description, bShowErrMsg)
             oReturnCollection = Nothing
+            If connection IsNot Nothing Then connection.Close()
         End Try
         reader = Nothing
         command = Nothing
@@ -272,6 +273,7 @@ Class clsSQLDatabase
         Catch ex As Exception
             WriteErrLog("DoSQLCommandNoQuery: " & Err.Description, bShowErrMsg)
             bOK = False
+            If connection IsNot Nothing Then connection.Close()
         End Try
         command = Nothing
         oSqlConnectionStringBuilder = Nothing

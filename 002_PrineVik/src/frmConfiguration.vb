@@ -266,10 +266,10 @@ Public Class frmConfiguration
             OpenFileDialog1.Multiselect = False
             ' Allows naming a file that does not exist yet.
             OpenFileDialog1.CheckFileExists = False
-            ' The dialog result is not read. After Cancel, FileName still holds the preset, so the
-            ' box gets the saved gCfg value rather than what was typed.
-            OpenFileDialog1.ShowDialog()
-            tbLogFile.Text = OpenFileDialog1.FileName
+            ' After Cancel the box keeps what was typed.
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+                tbLogFile.Text = OpenFileDialog1.FileName
+            End If
             OpenFileDialog1.FileName = ""
         Catch ex As Exception
             ErrLog.ErrorAction("Configuration - Open log file dialog " & ex.ToString)
@@ -284,8 +284,9 @@ Public Class frmConfiguration
             OpenFileDialog1.FileName = gCfg.LogFilterFileName
             OpenFileDialog1.Multiselect = False
             OpenFileDialog1.CheckFileExists = False
-            OpenFileDialog1.ShowDialog()
-            tbLogFilterFile.Text = OpenFileDialog1.FileName
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+                tbLogFilterFile.Text = OpenFileDialog1.FileName
+            End If
             OpenFileDialog1.FileName = ""
         Catch ex As Exception
             ErrLog.ErrorAction("Configuration - Open filter file dialog " & ex.ToString)
@@ -304,8 +305,9 @@ Public Class frmConfiguration
             OpenFileDialog1.InitialDirectory = "c:\"
             OpenFileDialog1.Multiselect = False
             OpenFileDialog1.CheckFileExists = False
-            OpenFileDialog1.ShowDialog()
-            tbPbIniPath.Text = OpenFileDialog1.FileName
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+                tbPbIniPath.Text = OpenFileDialog1.FileName
+            End If
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = ""
             OpenFileDialog1.InitialDirectory = ""

@@ -157,6 +157,7 @@ Public Class frmMain
             If Not MainStart() Then
                 MsgBox("Fehler beim Initialisieren vom Objekt.", MsgBoxStyle.Critical)
                 Me.Close()
+                Return
             End If
 
             'define reference.
@@ -666,20 +667,23 @@ Public Class frmMain
         Try
             If Me.AlcSpy Is Nothing Then Return
             If Me.AlcSpy.TelCom Is Nothing Then Return
+            ' A Case does not fall through to the next, so every state of a live session is in
+            ' one list. Before any connect the state is StartSession, and Disconnected has no link
+            ' left; neither has anything to drop.
             Select Case Me.AlcSpy.TelCom.ls
-                Case AlcSpyCtl.AlcCom.LogState.Authenticated
-                Case AlcSpyCtl.AlcCom.LogState.CommandLine
-                Case AlcSpyCtl.AlcCom.LogState.date_ans
-                Case AlcSpyCtl.AlcCom.LogState.date_ask
-                Case AlcSpyCtl.AlcCom.LogState.Disconnected
-                Case AlcSpyCtl.AlcCom.LogState.Logged
-                Case AlcSpyCtl.AlcCom.LogState.Login
-                Case AlcSpyCtl.AlcCom.LogState.Password
-                Case AlcSpyCtl.AlcCom.LogState.Spy_Started
+                Case AlcSpyCtl.AlcCom.LogState.Authenticated, _
+                     AlcSpyCtl.AlcCom.LogState.CommandLine, _
+                     AlcSpyCtl.AlcCom.LogState.date_ans, _
+                     AlcSpyCtl.AlcCom.LogState.date_ask, _
+                     AlcSpyCtl.AlcCom.LogState.Logged, _
+                     AlcSpyCtl.AlcCom.LogState.Login, _
+                     AlcSpyCtl.AlcCom.LogState.Password, _
+                     AlcSpyCtl.AlcCom.LogState.Spy_Started, _
+                     AlcSpyCtl.AlcCom.LogState.Spy_Starting
                     Me.AlcSpy.Disconnect()
                     Me.CloseRefDb()
                     Me.StatusConnectionIcon.Image = Me.ImageList1.Images(0)
-                Case AlcSpyCtl.AlcCom.LogState.Spy_Starting
+                Case AlcSpyCtl.AlcCom.LogState.Disconnected
                 Case AlcSpyCtl.AlcCom.LogState.StartSession
                 Case Else
             End Select
@@ -1187,8 +1191,8 @@ Public Class frmMain
                 If GetNewPosition(nL, nT) Then
                     nW = nL + Me.Width
                     nH = nT + Me.Height
-                    nX = e.X + Me.Top
-                    nY = e.Y + Me.Left
+                    nX = e.Y + Me.Top
+                    nY = e.X + Me.Left
                     If nX < nT Or nX > nH Or nY < nL Or nY > nW Then
                         Me.Visible = False
                         Me.Left = nL

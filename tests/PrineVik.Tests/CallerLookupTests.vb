@@ -57,6 +57,20 @@ Public Class CallerLookupTests
     End Sub
 
     <Fact>
+    Public Sub PhoneBookReadThatFailsReleasesTheBook()
+        Dim book As String = MakeDb(Path.Combine(TempDir(), "Kunden.mdb"), "RefBook.sql")
+        Exec(book, "INSERT INTO RefContacts VALUES ('1234567', '+49 301234567', 'Anna', 'Berg', 'Berg GmbH')")
+        Dim db As New PrineVik.clsMdbDatabase With {.mFile = book}
+        Dim fv As New PrineVik.clsMdbDatabase.rFieldValue
+        fv.sFieldName = "FirstName"
+        fv.eFieldType = PrineVik.clsMdbDatabase.eFieldDataType.TYPE_INTEGER
+        Dim fields As New Collection
+        fields.Add(fv)
+        Assert.Null(db.GetRecord("RefContacts", "PhoneNumber", "1234567", fields))
+        Assert.Equal(1, Exec(book, "DELETE FROM RefContacts"))
+    End Sub
+
+    <Fact>
     Public Sub CompleteNumberRules()
         Assert.Equal("+49 301234567", f.CompleteNumber("0049 30 1234567"))
         Assert.Equal("+49 301234567", f.CompleteNumber("1234567"))

@@ -120,7 +120,21 @@ Public Class ProgramTests
             Dim reconnect = GetType(PrineVik.frmMain).GetField("Reconnect_Time", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Assert.Equal(Date.Today.AddDays(1).AddHours(3), CDate(reconnect.GetValue(f)))
             Assert.True(Pump(3000, Function() f.AlcSpy.TelCom.ls = AlcSpyCtl.AlcCom.LogState.Disconnected))
+
+            ' A login that stops short of Spy, here on a wrong password, is dropped too.
+            f.AlcSpy.Connect("127.0.0.1", pbx.Port.ToString(), c.Login, c.PasswdPrompt, "Romprise", "mtcl", "falsch")
+            Assert.True(Pump(5000, Function() f.AlcSpy.TelCom.ls = AlcSpyCtl.AlcCom.LogState.Disconnected))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub MalformedConfigIsWrittenAnewAtStart()
+        File.WriteAllText(Path.Combine(ExeDir, "SELRODEX_Config.xml"), "<GlobalConfig><Port>")
+        WhenModal(Answer(DialogResult.Cancel))
+        f = New PrineVik.frmMain
+        f.Show()
+        Pump(100)
+        Assert.Contains("<Port>23</Port>", File.ReadAllText(Path.Combine(ExeDir, "SELRODEX_Config.xml")))
     End Sub
 
     <Fact>
@@ -194,6 +208,16 @@ Public Class ProgramTests
         Assert.Equal(123, f.FindListView.Columns(2).Width)
         Assert.Equal(4, f.FindListView.Columns(0).DisplayIndex)
         Assert.True(f.AllwaysOnTopToolStripMenuItem.Checked)
+
+        ' AutoMoveWindow leaves the window in place while the mouse is inside the corner it would
+        ' move to: here x 10 and y 2 over the list, above the window's top-left corner's target.
+        PrineVik.gCfg.AutoMoveWindow = True
+        Dim area As Drawing.Rectangle = Screen.GetWorkingArea(f)
+        f.SetBounds(area.Left + area.Width * 3 \ 10, area.Top + 215, area.Width * 6 \ 10, 220)
+        Dim at As Drawing.Point = f.Location
+        Dim mouseMove = GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        mouseMove.Invoke(f.FindListView, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 2, 0)})
+        Assert.Equal(at, f.Location)
     End Sub
 
 End Class
