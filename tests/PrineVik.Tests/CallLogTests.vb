@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Jobs P6 and P7: each call logged to SQL Server (table Robot) and to the TeliMan protocol
+''' Each call logged to SQL Server (table Robot) and to the TeliMan protocol
 ''' database, through frmMain's call handling.
 ''' </summary>
 Public Class CallLogTests

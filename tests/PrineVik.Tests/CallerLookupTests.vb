@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Job P5: an incoming call looked up in the reference phone books through frmMain.
+''' An incoming call looked up in the reference phone books through frmMain.
 ''' </summary>
 Public Class CallerLookupTests
     Implements IDisposable

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ''' <summary>
-''' Jobs P2, P3, P4 and P8-P11: the program's own settings, licence gate, state, logs, debug pane,
+''' The program's own settings, licence gate, state, logs, debug pane,
 ''' tray menu and layout, run through frmMain as the program starts it.
 ''' </summary>
 Public Class ProgramTests
