@@ -253,15 +253,15 @@ Public Class t3Event_Segment
     ''' any line so far was a SETUP. On an exception it shows a message box and returns False.
     ''' </summary>
     Public Function AppendLine(ByVal s As String) As Boolean
-        Dim s2() As String
+        Dim Lines() As String
         Dim i As Integer
-        Dim bb As Boolean
+        Dim bNewCall As Boolean
         Try
-            s2 = Split(s, vbNewLine, , CompareMethod.Binary)
-            For i = 0 To s2.Length - 1
-                bb = Add_Seg_Line(s2(i))
+            Lines = Split(s, vbNewLine, , CompareMethod.Binary)
+            For i = 0 To Lines.Length - 1
+                bNewCall = Add_Seg_Line(Lines(i))
             Next
-            Return bb
+            Return bNewCall
         Catch ex As Exception
             MsgBox("AppendLine Error " & ex.ToString, MsgBoxStyle.Critical)
         End Try

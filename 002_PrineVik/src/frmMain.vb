@@ -114,7 +114,7 @@ Public Class frmMain
     ''' </summary>
     Private Function GetPercet(ByVal nVal1 As Integer) As Decimal
         Try
-            Select Case CInt(nVal1)
+            Select Case nVal1
                 Case 10
                     Return CDec(0.3)
                 Case 20
@@ -185,7 +185,7 @@ Public Class frmMain
                 MakeTopMost(Me.Handle.ToInt32)
             End If
 
-            Me.Opacity = CDec(Me.GetPercet(CInt(gCfg.TransparencyPercent)))
+            Me.Opacity = Me.GetPercet(CInt(gCfg.TransparencyPercent))
 
             Me.SplitContainer1.Panel2Collapsed = Not gDebug
             Me.DebugLogToolStripMenuItem1.Checked = Not Me.SplitContainer1.Panel2Collapsed
@@ -232,8 +232,8 @@ Public Class frmMain
             'save to registry the values from our dialog
             gCfg.Top = Top
             gCfg.Left = Left
-            gCfg.Width = CInt(Width)
-            gCfg.Height = CInt(Height)
+            gCfg.Width = Width
+            gCfg.Height = Height
 
             gCfg.Column0_Width = Me.FindListView.Columns(0).Width
             gCfg.Column1_Width = Me.FindListView.Columns(1).Width
@@ -374,7 +374,7 @@ Public Class frmMain
             objConfig.bFlagOK = False
             objConfig.ShowDialog(Me)
             If objConfig.bFlagOK Then
-                Me.Opacity = CDec(Me.GetPercet(CInt(gCfg.TransparencyPercent)))
+                Me.Opacity = Me.GetPercet(CInt(gCfg.TransparencyPercent))
 
                 If objConfig.bFlagRestart Then
                     Me.Disconnect()
@@ -439,15 +439,13 @@ Public Class frmMain
     Private Sub SetTextMe(ByVal sText As String)
         Try
             Dim sNew As String = ClearT3(sText)
-            Dim sTemp As String
             ' The pane is emptied entirely once it passes 10000 characters, which keeps it
             ' bounded. The text being added always survives the reset.
             If Me.DebugTextBox.Text.Length > 10000 Then
                 Me.DebugTextBox.Text = ""
             End If
 
-            sTemp = Me.DebugTextBox.Text & sNew
-            Me.DebugTextBox.Text = sTemp
+            Me.DebugTextBox.Text = Me.DebugTextBox.Text & sNew
 
             ' Focus and caret at the end, so ScrollToCaret brings the newest line into view.
             Me.DebugTextBox.Focus()
@@ -859,13 +857,7 @@ Public Class frmMain
                             sNew = "+49 " & Mid(sNew, 2, 3) & " " & Microsoft.VisualBasic.Right(sNew, Len(sNew) - 4)
                         End If
                     Else
-                        Dim sTemp As String
-                        sTemp = sNew
-                        sTemp = ""
-                        '(A)
-                        Dim sTemp2 As String
-                        sTemp2 = sNew
-                        sNew = "+49 " & Mid(sTemp, 2) & " " & sTemp2
+                        sNew = "+49  " & sNew
                     End If
                 ElseIf sCountryCode = "420" Then
                     sNew = "+" & sCountryCode & " " & sNew
@@ -880,13 +872,7 @@ Public Class frmMain
                     Else
                         sNew = "0" & Mid(sNew, 4)
                     End If
-                    Dim sTemp As String
-                    sTemp = sNew
-                    sTemp = ""
-                    '(A)
-                    Dim sTemp2 As String
-                    sTemp2 = sNew
-                    sNew = "+" & sCountryCode & " " & Mid(sTemp, 2) & sTemp2
+                    sNew = "+" & sCountryCode & " " & sNew
                 End If
             End If
             CompleteNumber = sNew
